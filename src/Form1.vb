@@ -21,14 +21,14 @@ Public Class Form1
         Directory.SetAccessControl(Str_Path, dirInfo)
     End Sub
     Private Sub btn_Setup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Setup.Click
+        ' The Windows folder is taken as the system directory minus "\system32", e.g.
+        ' C:\WINDOWS\system32 gives C:\WINDOWS. Replace compares case-sensitively by default.
+        Dim Str_p As String = Replace(Environment.SystemDirectory, "\system32", "")
         Try
             If txt_SetupPath.Text = "" Then
                 MsgBox("错误，安装路径不能为空！")
                 Exit Sub
             End If
-            ' The Windows folder is taken as the system directory minus "\system32", e.g.
-            ' C:\WINDOWS\system32 gives C:\WINDOWS. Replace compares case-sensitively by default.
-            Dim Str_p As String = Replace(Environment.SystemDirectory, "\system32", "")
             ' A php.ini in the Windows folder counts as an earlier install, so nothing is copied.
             If File.Exists(Str_p + "\php.ini") = True Then
                 MsgBox("错误，系统已安装PHP，如要重新安装请先卸载干净！")
@@ -99,14 +99,17 @@ Public Class Form1
             btn_ReadFolder.Enabled = True
             Label3.Visible = False
             PB.Visible = False
-        Catch
-            MsgBox("系统错误！请确认磁盘路径是否存在！")
+        Catch ex As Exception
+            MsgBox("系统错误！请确认磁盘路径是否存在！" + vbNewLine + ex.Message)
             btn_Setup.Enabled = True
             txt_SetupPath.Enabled = True
             btn_ReadFolder.Enabled = True
             Label3.Visible = False
             PB.Visible = False
             PB.Value = 0
+            ' An earlier php.ini stops the install above, so one here was copied by this run. It
+            ' goes, and a retry isn't refused.
+            File.Delete(Str_p + "\php.ini")
         End Try
        
     End Sub

@@ -13,6 +13,7 @@ Public Class Form1Tests
     Private ReadOnly IniPath As String = Replace(Environment.SystemDirectory, "\system32", "") + "\php.ini"
     Private ReadOnly Work As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly Form As New Form1()
+    Private IniWhenAsked As String ' the Windows folder's php.ini while the last message box showed
 
     Public Sub New()
         Directory.CreateDirectory(Work)
@@ -52,6 +53,7 @@ Public Class Form1Tests
         Answering(AddressOf DirectCast(Ctl("btn_Setup"), Button).PerformClick,
                   Sub(box)
                       text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+                      IniWhenAsked = If(File.Exists(IniPath), File.ReadAllText(IniPath), Nothing)
                       box.Close()
                   End Sub)
         Return text
@@ -77,11 +79,15 @@ Public Class Form1Tests
     Public Sub Install_CopiesBundleAndPhpIni()
         Dim target As String = Path.Combine(Work, "phpzend")
         Try
-            Install(target)
+            ' Under Mono the permissions step fails, so the install ends in its error message.
+            Dim failed As String = Install(target)
             Assert.True(File.Exists(Path.Combine(target, "php", "ext", "php_gd2.dll")))
             Assert.True(File.Exists(Path.Combine(target, "Zend", "ZendOptimizer-3.3.0", "lib", "ZendExtensionManager.dll")))
-            Assert.Equal(File.ReadAllText(Path.Combine(Application.StartupPath, "php", "php.ini-dist")), File.ReadAllText(IniPath))
+            Assert.Equal(File.ReadAllText(Path.Combine(Application.StartupPath, "php", "php.ini-dist")), IniWhenAsked)
             AssertReady()
+            ' The failed run leaves no php.ini behind, so a retry runs again instead of being refused.
+            Assert.False(File.Exists(IniPath))
+            Assert.Equal(failed, Install(target))
         Finally
             File.Delete(IniPath)
         End Try
@@ -105,7 +111,9 @@ Public Class Form1Tests
     <Fact>
     Public Sub Install_ReportsCopyItCannotMake()
         File.WriteAllText(Path.Combine(Work, "php"), "") ' a file where the bundle's php folder goes
-        Assert.Equal("系统错误！请确认磁盘路径是否存在！", Install(Work))
+        Dim text As String = Install(Work)
+        Assert.StartsWith("系统错误！请确认磁盘路径是否存在！" + vbNewLine, text)
+        Assert.Contains(Work, text) ' the cause, naming the path, is shown and not dropped
         Assert.False(File.Exists(IniPath))
         AssertReady()
         Assert.Equal(0, DirectCast(Ctl("PB"), ProgressBar).Value)
