@@ -99,6 +99,7 @@ Public Class Form1
             btn_ReadFolder.Enabled = True
             Label3.Visible = False
             PB.Visible = False
+            PB.Value = 0
         Catch ex As Exception
             MsgBox("系统错误！请确认磁盘路径是否存在！" + vbNewLine + ex.Message)
             btn_Setup.Enabled = True
