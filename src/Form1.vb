@@ -6,19 +6,19 @@ Public Class Form1
     ''' value adds no rules.
     ''' </summary>
     Public Shared Sub Lob_Newpath(ByVal Str_User As String, ByVal Str_Path As String, ByVal ACLType As Integer)
-        Dim dirInfo As New System.Security.AccessControl.DirectorySecurity '要使用的类
+        Dim dirSecurity As New System.Security.AccessControl.DirectorySecurity '要使用的类
         My.Computer.FileSystem.CreateDirectory(Str_Path)
         Select Case ACLType
             Case 1
                 ' One rule inherits to subfolders and the other to files, so together they cover
                 ' both.
-                dirInfo.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ContainerInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
-                dirInfo.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
+                dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ContainerInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
+                dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.FullControl, System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
             Case 2
-                dirInfo.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.ReadAndExecute, System.Security.AccessControl.InheritanceFlags.ContainerInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
-                dirInfo.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.ReadAndExecute, System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
+                dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.ReadAndExecute, System.Security.AccessControl.InheritanceFlags.ContainerInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
+                dirSecurity.AddAccessRule(New System.Security.AccessControl.FileSystemAccessRule(Str_User, System.Security.AccessControl.FileSystemRights.ReadAndExecute, System.Security.AccessControl.InheritanceFlags.ObjectInherit, System.Security.AccessControl.PropagationFlags.None, System.Security.AccessControl.AccessControlType.Allow))
         End Select
-        Directory.SetAccessControl(Str_Path, dirInfo)
+        Directory.SetAccessControl(Str_Path, dirSecurity)
     End Sub
     Private Sub btn_Setup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Setup.Click
         ' The Windows folder is taken as the system directory minus "\system32", e.g.
