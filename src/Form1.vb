@@ -23,14 +23,14 @@ Public Class Form1
     Private Sub btn_Setup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Setup.Click
         ' The Windows folder is taken as the system directory minus "\system32", e.g.
         ' C:\WINDOWS\system32 gives C:\WINDOWS. Replace compares case-sensitively by default.
-        Dim Str_p As String = Replace(Environment.SystemDirectory, "\system32", "")
+        Dim Str_WinPath As String = Replace(Environment.SystemDirectory, "\system32", "")
         Try
             If txt_SetupPath.Text = "" Then
                 MsgBox("错误，安装路径不能为空！")
                 Exit Sub
             End If
             ' A php.ini in the Windows folder counts as an earlier install, so nothing is copied.
-            If File.Exists(Str_p + "\php.ini") = True Then
+            If File.Exists(Str_WinPath + "\php.ini") = True Then
                 MsgBox("错误，系统已安装PHP，如要重新安装请先卸载干净！")
                 Exit Sub
             End If
@@ -53,14 +53,14 @@ Public Class Form1
             My.Computer.FileSystem.CopyDirectory(Application.StartupPath + "\Zend", txt_SetupPath.Text + "\Zend", True)
             PB.Value += 1
             ' This overwrites any php.ini and must come before it is read back below.
-            File.Copy(Application.StartupPath + "\php\php.ini-dist", Str_p + "\php.ini", True)
+            File.Copy(Application.StartupPath + "\php\php.ini-dist", Str_WinPath + "\php.ini", True)
             '----------------------------
             PB.Value += 1
             Lob_Newpath("everyone", txt_SetupPath.Text + "\php", 2)
             PB.Value += 1
             Lob_Newpath("everyone", txt_SetupPath.Text + "\zend", 2)
             PB.Value += 1
-            Dim Str_text As String = File.ReadAllText(Str_p + "\php.ini")
+            Dim Str_text As String = File.ReadAllText(Str_WinPath + "\php.ini")
             PB.Value += 1
             ' Every "./" in the file is rewritten. With the default path, extension_dir "./"
             ' becomes d:\phpzend\php\ext.
@@ -77,7 +77,7 @@ Public Class Form1
             Str_text += vbNewLine + "zend_extension_manager.optimizer_ts=""" + txt_SetupPath.Text + "\Zend\ZendOptimizer-3.3.0\lib\Optimizer-3.3.0"""
             Str_text += vbNewLine + "zend_extension_ts=""" + txt_SetupPath.Text + "\Zend\ZendOptimizer-3.3.0\lib\ZendExtensionManager.dll""" + vbNewLine
             PB.Value += 1
-            File.WriteAllText(Str_p + "\php.ini", Str_text)
+            File.WriteAllText(Str_WinPath + "\php.ini", Str_text)
             '---------------------------- 
             PB.Value += 1
             ' The libraries overwrite any copies of the same name already in the system directory.
@@ -110,7 +110,7 @@ Public Class Form1
             PB.Value = 0
             ' An earlier php.ini stops the install above, so one here was copied by this run. It
             ' goes, and a retry isn't refused.
-            File.Delete(Str_p + "\php.ini")
+            File.Delete(Str_WinPath + "\php.ini")
         End Try
        
     End Sub
