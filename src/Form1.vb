@@ -117,9 +117,7 @@ Public Class Form1
 
     Private Sub btn_ReadFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ReadFolder.Click
         Dim Fb As New System.Windows.Forms.FolderBrowserDialog()
-        Dim Fbresult As DialogResult
-        Fbresult = Fb.ShowDialog()
-        If Fbresult = DialogResult.OK Then
+        If Fb.ShowDialog() = DialogResult.OK Then
             txt_SetupPath.Text = Fb.SelectedPath
         End If
     End Sub
